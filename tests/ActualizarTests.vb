@@ -1,0 +1,60 @@
+Imports System.IO
+Imports Xunit
+
+' The updater is started as a user starts it: the built sysactmod.exe under Mono with one argument.
+Public Class ActualizarTests
+    Private ReadOnly m_strBin As String = Path.GetDirectoryName(GetType(ActualizarTests).Assembly.Location)
+
+    Private Function NuevaCarpeta() As String
+        Dim strCarpeta As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Directory.CreateDirectory(Path.Combine(strCarpeta, "app"))
+        Return strCarpeta
+    End Function
+
+    ' Runs the updater until it ends by itself; returns what it and the programs it started printed.
+    Private Function Actualizar(ByVal strArgumento As String, ByRef intId As Integer) As String
+        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(m_strBin, "sysactmod.exe") & """ " & strArgumento)
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        Dim p As Process = Process.Start(psi)
+        intId = p.Id
+        Dim strSalida As String = p.StandardOutput.ReadToEnd()
+        Assert.True(p.WaitForExit(60000), "the updater did not end")
+        Assert.Equal(0, p.ExitCode)
+        Return strSalida
+    End Function
+
+    <Fact>
+    Public Sub U1_CierraLaAppCopiaYLaReinicia()
+        Dim strCarpeta As String = NuevaCarpeta()
+        Dim strApp As String = Path.Combine(strCarpeta, "app", "App.exe")
+        Dim strNueva As String = Path.Combine(strCarpeta, "nueva")
+        Directory.CreateDirectory(Path.Combine(strNueva, "sub"))
+        File.Copy(Path.Combine(m_strBin, "App.exe"), Path.Combine(strNueva, "App.exe"))
+        File.WriteAllText(Path.Combine(strNueva, "a.txt"), "nuevo")
+        File.WriteAllText(Path.Combine(strNueva, "sub", "b.txt"), "sub")
+        ' A native program named App.exe shows as process "App", as the real application would.
+        File.Copy("/bin/sleep", strApp)
+        Dim pApp As Process = Process.Start(strApp, "120")
+
+        Dim intId As Integer
+        Dim strSalida As String = Actualizar("""*" & strApp & "*" & strNueva & "*" & Path.Combine(strCarpeta, "local.sdf") & """", intId)
+
+        Assert.True(pApp.WaitForExit(5000), "the running copy was not closed")
+        Assert.Equal("nuevo", File.ReadAllText(Path.Combine(strCarpeta, "app", "a.txt")))
+        Assert.Equal("sub", File.ReadAllText(Path.Combine(strCarpeta, "app", "sub", "b.txt")))
+        Assert.Contains("App " & intId, strSalida)
+    End Sub
+
+    <Fact>
+    Public Sub U2_SinArgumentoOSinCarpetaNuevaNoCopia()
+        Dim intId As Integer
+        Actualizar("", intId)
+
+        Dim strCarpeta As String = NuevaCarpeta()
+        Dim strSalida As String = Actualizar("""*" & Path.Combine(strCarpeta, "app", "App.exe") & "*" & Path.Combine(strCarpeta, "no") & "*x.sdf""", intId)
+        Assert.Empty(Directory.GetFileSystemEntries(Path.Combine(strCarpeta, "app")))
+        Assert.DoesNotContain("App ", strSalida)
+    End Sub
+End Class
