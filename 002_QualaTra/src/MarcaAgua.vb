@@ -10,6 +10,7 @@ Public Class MarcaAgua
 
     Public Sub New()
         MyBase.New()
+        InitializeComponent()
     End Sub
  
 End Class

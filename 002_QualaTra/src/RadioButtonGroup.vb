@@ -130,6 +130,30 @@ Friend Class DesignerRadioButtonItem
 
 End Class
 
+''' <summary>
+''' Container of RadioGroupItem options, one choice among them. The top-down flow lays the items
+''' one under another as they are added.
+''' </summary>
+<Designer(GetType(DesignerRadioButtonGroup))> _
+Public Class RadioButtonGroup
+    Inherits FlowLayoutPanel
+
+    Private m_Items As RadioGroupItemCollection
+
+    Public Sub New()
+        MyBase.New()
+        m_Items = New RadioGroupItemCollection(Me)
+        Me.FlowDirection = FlowDirection.TopDown
+    End Sub
+
+    <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)> _
+    Public ReadOnly Property Items() As RadioGroupItemCollection
+        Get
+            Return m_Items
+        End Get
+    End Property
+End Class
+
 Public Class RadioGroupItemCollection
     Inherits CollectionBase
 

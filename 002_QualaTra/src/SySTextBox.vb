@@ -1,0 +1,3 @@
+Public Class SySTextBox
+    Inherits System.Windows.Forms.TextBox
+End Class

@@ -1,0 +1,3 @@
+Public Class SySTextBoxButton
+    Inherits System.Windows.Forms.TextBox
+End Class
