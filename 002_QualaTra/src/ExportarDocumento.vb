@@ -80,7 +80,8 @@ Partial Public Class ExportarDocumento
                 .chkPuntoComa.Checked = m_SyS.Separador = TipoSeparador.PuntoComa
                 .chkComa.Checked = m_SyS.Separador = TipoSeparador.Coma
                 .chkTabulador.Checked = m_SyS.Separador = TipoSeparador.Tabulador
-                .chkEspacio.Checked = m_SyS.Separador = TipoSeparador.Otro
+                .chkEspacio.Checked = m_SyS.Separador = TipoSeparador.Espacio
+                .chkOtroSeparador.Checked = m_SyS.Separador = TipoSeparador.Otro
                 .txtSeparadorPersonalizado.Text = m_SyS.SeparadorPersonalizado
                 ActDes(.txtSeparadorPersonalizado, .chkOtroSeparador.CheckState = CheckState.Checked, Nothing, "Vacio", "Vacio")
                 .cboDelimitadorTexto.Text = m_SyS.DelimitadorTexto
@@ -178,28 +179,28 @@ Partial Public Class ExportarDocumento
             ExportarSinCajaDialogo()
         End If
     End Sub
-    Private Sub ExportarSinCajaDialogo()
+    Friend Function ExportarSinCajaDialogo() As Boolean
         Select Case m_SyS.TipoArchivo
             ' CSV and TXT share one writer. The file type only changes the extension added in
             ' AsignarNombreRutaArchivo.
             Case Tipos.csv, Tipos.txt
                 If TypeOf m_Objeto Is DataGridView Then
-                    f_blnExportarDataGridViewCsvTxt()
+                    ExportarSinCajaDialogo = f_blnExportarDataGridViewCsvTxt()
                 Else
                     If TypeOf m_Objeto Is DataTable Then
-                        f_blnExportarDataTableCsvTxt()
+                        ExportarSinCajaDialogo = f_blnExportarDataTableCsvTxt()
                     End If
                 End If
             Case Tipos.xml2003
                 If TypeOf m_Objeto Is DataGridView Then
-                    f_blnExportarDataGridViewXMLExcel2003()
+                    ExportarSinCajaDialogo = f_blnExportarDataGridViewXMLExcel2003()
                 Else
                     If TypeOf m_Objeto Is DataTable Then
-                        f_blnExportarDataTableXMLExcel2003()
+                        ExportarSinCajaDialogo = f_blnExportarDataTableXMLExcel2003()
                     End If
                 End If
         End Select
-    End Sub
+    End Function
 
     Private Sub exportar_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' Pins the control to the parent's top-left corner at exactly the background image's
@@ -245,15 +246,15 @@ Partial Public Class ExportarDocumento
             SW = New IO.StreamWriter(m_SyS.RutaNombreArchivo, False, System.Text.Encoding.Default)
             intMaxCol = dgv.ColumnCount - 1
             ' With TodasFilas the range is the whole grid, starting at index 0. Otherwise
-            ' DesdeFila and HastaFila are used exactly as stored, as row indexes with both
-            ' ends included.
+            ' DesdeFila and HastaFila are row numbers from 1, as the dialog shows them, with
+            ' both ends included.
             If m_SyS.TodasFilas Then
                 ' RowCount includes the new-row placeholder when the grid allows adding rows.
                 ' That row has Nothing in every cell and is written as empty fields.
                 intHastaFila = dgv.RowCount - 1
             ElseIf Not m_SyS.TodasFilas Then
-                intDesdeFila = m_SyS.DesdeFila
-                intHastaFila = m_SyS.HastaFila
+                intDesdeFila = m_SyS.DesdeFila - 1
+                intHastaFila = m_SyS.HastaFila - 1
             End If
             For intRow = intDesdeFila To intHastaFila
                 strFila = "" 'Inicializo la variable
@@ -327,8 +328,8 @@ Partial Public Class ExportarDocumento
             If m_SyS.TodasFilas Then
                 intHastaFila = dtb.Rows.Count - 1
             ElseIf Not m_SyS.TodasFilas Then
-                intDesdeFila = m_SyS.DesdeFila
-                intHastaFila = m_SyS.HastaFila
+                intDesdeFila = m_SyS.DesdeFila - 1
+                intHastaFila = m_SyS.HastaFila - 1
             End If
             For intRow = intDesdeFila To intHastaFila
                 strFila = "" 'Inicializo la variable
