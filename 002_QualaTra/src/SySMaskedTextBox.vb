@@ -42,13 +42,13 @@ Public Class SySMaskedTextBox
     End Sub
 
     ''' <summary>
-    ''' Sends Tab on Enter when Vacio is True, or when the text is blank after trimming and AutoTab
-    ''' is True. The callers pass 1, which becomes True.
+    ''' Sends Tab on Enter when Vacio is True, or when the text is not blank after trimming and
+    ''' AutoTab is True. The callers pass 1, which becomes True.
     ''' </summary>
     Private Sub EC(ByRef Objeto As Object, ByVal KeyChar As Char, Optional ByRef Vacio As Boolean = False, Optional ByRef AutoTab As Boolean = True)
         If Vacio And Asc(KeyChar) = 13 Then
             SendKeys.Send("{tab}")
-        ElseIf Trim(Objeto.text) = "" And Asc(KeyChar) = 13 And AutoTab Then
+        ElseIf Trim(Objeto.text) <> "" And Asc(KeyChar) = 13 And AutoTab Then
             SendKeys.Send("{tab}")
         End If
     End Sub
@@ -56,7 +56,7 @@ Public Class SySMaskedTextBox
     Private Sub SySMaskedTextBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
         If e.KeyChar = Chr(13) Then
             ' A valid date reaches EC with AllowNullValue as Vacio. The text is not blank, so EC
-            ' moves on only when AllowNullValue is True.
+            ' moves on.
             If m_Sys.AutoTab And IsDate(sender.Text) Then
                 EC(sender, e.KeyChar, m_Sys.AllowNullValue, 1)
             ElseIf m_Sys.AllowNullValue Then
