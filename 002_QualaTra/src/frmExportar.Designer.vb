@@ -106,11 +106,11 @@ Partial Class frmExportar
         '
         'grpFilas
         '
-        Me.grpFilas.Controls.Add(Me.rbtTodo)
-        Me.grpFilas.Controls.Add(Me.rbtSeleccion)
-        Me.grpFilas.Controls.Add(Me.nupDesde)
-        Me.grpFilas.Controls.Add(Me.lblHasta)
         Me.grpFilas.Controls.Add(Me.nupHasta)
+        Me.grpFilas.Controls.Add(Me.lblHasta)
+        Me.grpFilas.Controls.Add(Me.nupDesde)
+        Me.grpFilas.Controls.Add(Me.rbtSeleccion)
+        Me.grpFilas.Controls.Add(Me.rbtTodo)
         Me.grpFilas.Location = New System.Drawing.Point(12, 94)
         Me.grpFilas.Name = "grpFilas"
         Me.grpFilas.Size = New System.Drawing.Size(250, 96)
@@ -135,26 +135,26 @@ Partial Class frmExportar
         '
         'nupDesde
         '
-        Me.nupDesde.Location = New System.Drawing.Point(70, 46)
+        Me.nupDesde.Location = New System.Drawing.Point(80, 46)
         Me.nupDesde.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.nupDesde.Name = "nupDesde"
-        Me.nupDesde.Size = New System.Drawing.Size(60, 20)
+        Me.nupDesde.Size = New System.Drawing.Size(56, 20)
         Me.nupDesde.TabIndex = 2
         '
         'lblHasta
         '
         Me.lblHasta.AutoSize = True
-        Me.lblHasta.Location = New System.Drawing.Point(136, 48)
+        Me.lblHasta.Location = New System.Drawing.Point(144, 48)
         Me.lblHasta.Name = "lblHasta"
         Me.lblHasta.TabIndex = 3
         Me.lblHasta.Text = "Hasta"
         '
         'nupHasta
         '
-        Me.nupHasta.Location = New System.Drawing.Point(180, 46)
+        Me.nupHasta.Location = New System.Drawing.Point(184, 46)
         Me.nupHasta.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.nupHasta.Name = "nupHasta"
-        Me.nupHasta.Size = New System.Drawing.Size(60, 20)
+        Me.nupHasta.Size = New System.Drawing.Size(56, 20)
         Me.nupHasta.TabIndex = 4
         '
         'grpSeparador
