@@ -35,13 +35,16 @@ Public Class ActualizarTests
         File.WriteAllText(Path.Combine(strNueva, "a.txt"), "nuevo")
         File.WriteAllText(Path.Combine(strNueva, "sub", "b.txt"), "sub")
         ' A native program named App.exe shows as process "App", as the real application would.
+        File.WriteAllText(Path.Combine(strCarpeta, "app", "a.txt"), "viejo")
         File.Copy("/bin/sleep", strApp)
         Dim pApp As Process = Process.Start(strApp, "120")
+        Dim pOtra As Process = Process.Start(strApp, "120")
 
         Dim intId As Integer
         Dim strSalida As String = Actualizar("""*" & strApp & "*" & strNueva & "*" & Path.Combine(strCarpeta, "local.sdf") & """", intId)
 
         Assert.True(pApp.WaitForExit(5000), "the running copy was not closed")
+        Assert.True(pOtra.WaitForExit(5000), "the second running copy was not closed")
         Assert.Equal("nuevo", File.ReadAllText(Path.Combine(strCarpeta, "app", "a.txt")))
         Assert.Equal("sub", File.ReadAllText(Path.Combine(strCarpeta, "app", "sub", "b.txt")))
         Assert.Contains("App " & intId, strSalida)

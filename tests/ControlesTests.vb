@@ -196,7 +196,18 @@ Public Class ControlesTests
                     mtb.Focus()
                 End Sub,
                 Sub() SendKeys.Send("{ENTER}"),
-                Sub() Assert.True(btn.Focused))
+                Sub()
+                    Assert.True(btn.Focused)
+                    ' With AllowNullValue, Enter on text that is no date puts NullValue in and moves on.
+                    mtb.SyS.AllowNullValue = True
+                    mtb.Text = "x"
+                    mtb.Focus()
+                End Sub,
+                Sub() SendKeys.Send("{ENTER}"),
+                Sub()
+                    Assert.True(btn.Focused)
+                    Assert.Equal("06/15/2020", mtb.Text)
+                End Sub)
     End Sub
 
     <Fact>

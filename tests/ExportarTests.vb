@@ -109,6 +109,21 @@ Public Class ExportarTests
     End Sub
 
     <Fact>
+    Public Sub Excel2003_TiposSegunElTexto()
+        Dim dtb As New DataTable
+        For intCol As Integer = 0 To 3
+            dtb.Columns.Add("c" & intCol)
+        Next
+        dtb.Rows.Add("0123", "1.234.567", "10:30:00", "<a&b>")
+        dtb.Rows.Add() : dtb.Rows.Add()
+        Dim c As XElement()() = Celdas(dtb)
+        Celda(c(1)(0), "String", "s67", "0123")
+        Celda(c(1)(1), "String", "s67", "1.234.567")
+        Celda(c(1)(2), "DateTime", "s70", "1899-12-31T10:30:00.000")
+        Celda(c(1)(3), "String", "s67", "<a&b>")
+    End Sub
+
+    <Fact>
     Public Sub E5_DialogoExportaSegunSusOpcionesYCancelarNoEscribe()
         Dim exp As ExportarDocumento = Exportador(ExportarDocumento.Tipos.csv, ExportarDocumento.TipoSeparador.Coma)
         Dim blnComa, blnOtroActivo As Boolean
