@@ -5,12 +5,6 @@ Imports Xunit
 Public Class ActualizarTests
     Private ReadOnly m_strBin As String = Path.GetDirectoryName(GetType(ActualizarTests).Assembly.Location)
 
-    Private Function NuevaCarpeta() As String
-        Dim strCarpeta As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
-        Directory.CreateDirectory(Path.Combine(strCarpeta, "app"))
-        Return strCarpeta
-    End Function
-
     ' Runs the updater until it ends by itself; returns what it and the programs it started printed.
     Private Function Actualizar(ByVal strArgumento As String, ByRef intId As Integer) As String
         Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(m_strBin, "sysactmod.exe") & """ " & strArgumento)
@@ -28,6 +22,7 @@ Public Class ActualizarTests
     <Fact>
     Public Sub U1_CierraLaAppCopiaYLaReinicia()
         Dim strCarpeta As String = NuevaCarpeta()
+        Directory.CreateDirectory(Path.Combine(strCarpeta, "app"))
         Dim strApp As String = Path.Combine(strCarpeta, "app", "App.exe")
         Dim strNueva As String = Path.Combine(strCarpeta, "nueva")
         Directory.CreateDirectory(Path.Combine(strNueva, "sub"))
@@ -56,6 +51,7 @@ Public Class ActualizarTests
         Actualizar("", intId)
 
         Dim strCarpeta As String = NuevaCarpeta()
+        Directory.CreateDirectory(Path.Combine(strCarpeta, "app"))
         Dim strSalida As String = Actualizar("""*" & Path.Combine(strCarpeta, "app", "App.exe") & "*" & Path.Combine(strCarpeta, "no") & "*x.sdf""", intId)
         Assert.Empty(Directory.GetFileSystemEntries(Path.Combine(strCarpeta, "app")))
         Assert.DoesNotContain("App ", strSalida)

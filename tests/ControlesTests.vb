@@ -79,6 +79,7 @@ Public Class ControlesTests
                          Assert.False(chk1.Checked)
                      End Sub)
     End Sub
+
     <Fact>
     Public Sub C2_SySGroupBoxTFActivaSusControlesConSi()
         Dim grp As New SySGroupBoxTF With {.Text = "Opciones"}
