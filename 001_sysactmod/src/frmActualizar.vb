@@ -69,7 +69,12 @@ Public Class frmActualizar
             If Not Proceso Is Nothing Then
                 If Proceso.ProcessName.ToLower = strNombreProc.ToLower() Then
                     lstProcesos.Items.Add(Proceso.ProcessName)
-                    Proceso.Kill()
+                    ' A copy that has just ended, or that this user may not close, is passed over.
+                    Try
+                        Proceso.Kill()
+                    Catch ex As Exception
+                        Continue For
+                    End Try
                     bBuscando = True
                     ' Only one copy is killed per tick, so several copies take several ticks.
                     Exit For
@@ -104,8 +109,12 @@ Public Class frmActualizar
         lblMensajes.Text = "Cargando Parámetros..."
         ' The whole command line, executable path included, is split on "*", so piece 1 is the
         ' application's executable, piece 2 the source folder and piece 3 the local database;
-        ' fewer than four pieces ends in an error here.
+        ' with fewer than four pieces the updater closes.
         m_strParametros = Environment.CommandLine.Split("*")
+        If m_strParametros.Length < 4 Then
+            Me.Close()
+            Exit Sub
+        End If
         ' The trailing backslash is needed because the restart path appends the file name to this
         ' folder directly.
         m_strDestino = System.IO.Path.GetDirectoryName(m_strParametros(1)) & "\"
