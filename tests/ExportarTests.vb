@@ -101,8 +101,11 @@ Public Class ExportarTests
 
     <Fact>
     Public Sub E4_GrillaAExcel2003()
-        Dim c As XElement()() = Celdas(Grilla())
+        Dim dgv As DataGridView = Grilla()
+        dgv.Columns(3).HeaderText = "Nulo <&>"
+        Dim c As XElement()() = Celdas(dgv)
         Assert.Equal("TEXTO", c(0)(0).Value)
+        Assert.Equal("NULO <&>", c(0)(3).Value)
         Celda(c(1)(0), "String", "s67", "uno")
         Celda(c(1)(1), "Number", Nothing, "7")
         Celda(c(1)(2), "DateTime", "s69", "2024-01-02T00:00:00.000")
@@ -114,9 +117,12 @@ Public Class ExportarTests
         For intCol As Integer = 0 To 3
             dtb.Columns.Add("c" & intCol)
         Next
-        dtb.Rows.Add("0123", "1.234.567", "10:30:00", "<a&b>")
+        dtb.Columns.Add("c&4")
+        dtb.Rows.Add("0123", "1.234.567", "10:30:00", "<a&b>", "12345678.91")
         dtb.Rows.Add() : dtb.Rows.Add()
         Dim c As XElement()() = Celdas(dtb)
+        Assert.Equal("c&4", c(0)(4).Value)
+        Celda(c(1)(4), "Number", Nothing, "12345678.91")
         Celda(c(1)(0), "String", "s67", "0123")
         Celda(c(1)(1), "String", "s67", "1.234.567")
         Celda(c(1)(2), "DateTime", "s70", "1899-12-31T10:30:00.000")
@@ -159,6 +165,12 @@ Public Class ExportarTests
         exp.Exportar(Tabla(), True)
         Assert.True(blnOtro)
         Assert.Empty(Directory.GetFiles(m_strCarpeta))
+
+        ' An empty table opens the dialog too.
+        Dim blnAbierto As Boolean
+        EnDialogo(Of frmExportar)(Sub(frm) blnAbierto = True)
+        exp.Exportar(Tabla().Clone(), True)
+        Assert.True(blnAbierto)
     End Sub
 
     <Fact>
@@ -172,6 +184,7 @@ Public Class ExportarTests
 
         eventos.Clear()
         exp.SyS.Ruta = Path.Combine(m_strCarpeta, "no existe")
+        EnDialogo(Of Form)(Sub(frm) frm.Close())
         exp.Exportar(Grilla(), False)
         Assert.Equal({"antes"}, eventos)
     End Sub

@@ -68,8 +68,8 @@ Partial Public Class ExportarDocumento
             .rbtTodo.Checked = m_SyS.TodasFilas
             .rbtSeleccion.Checked = Not m_SyS.TodasFilas
             ' Maximum is set before Value because a NumericUpDown rejects a Value above its
-            ' Maximum.
-            .nupDesde.Maximum = m_SyS.HastaFila
+            ' Maximum. Math.Max keeps DesdeFila 1 in range when an empty source gives HastaFila 0.
+            .nupDesde.Maximum = Math.Max(m_SyS.HastaFila, m_SyS.DesdeFila)
             .nupDesde.Value = m_SyS.DesdeFila
             .nupHasta.Maximum = m_SyS.HastaFila
             .nupHasta.Value = m_SyS.HastaFila
@@ -292,6 +292,7 @@ Partial Public Class ExportarDocumento
             RaiseEvent AfterExport(Me, New System.EventArgs)
             Return True
         Catch ex As Exception
+            MsgBox(ex.Message)
             If SW IsNot Nothing Then SW.Close()
             Return False
         End Try
@@ -355,7 +356,7 @@ Partial Public Class ExportarDocumento
             RaiseEvent AfterExport(Me, New System.EventArgs)
             Return True
         Catch ex As Exception
-            ' Unlike the grid writer, this one shows the error text to the user before
+            ' Like the grid writer, this one shows the error text to the user before
             ' returning False.
             MsgBox(ex.Message)
             If SW IsNot Nothing Then SW.Close()
@@ -415,11 +416,9 @@ Partial Public Class ExportarDocumento
                 Style = "s72"
                 If Int(a) <> a Then
                     ' Rounds to two decimals and normalises the decimal mark to "." for the
-                    ' XML. Example: 1234.567 gives "1,234.57" with N2, CSng reads it back as
-                    ' 1234.57, and a comma-decimal culture's "1234,57" becomes "1234.57". CSng
-                    ' keeps about seven significant digits, so longer amounts lose further
-                    ' digits.
-                    a = CSng(Format(CDbl(a), "N2"))
+                    ' XML. Example: 1234.567 gives "1,234.57" with N2, CDbl reads it back as
+                    ' 1234.57, and a comma-decimal culture's "1234,57" becomes "1234.57".
+                    a = CDbl(Format(CDbl(a), "N2"))
                     a = Replace(a, ",", ".")
                 End If
 
@@ -436,7 +435,7 @@ Partial Public Class ExportarDocumento
             ElseIf Int(a) <> a Then
                 ' The same two-decimal rounding and "." normalisation as the currency branch,
                 ' written without a style so the column style applies.
-                a = CSng(Format(CDbl(a), "N2"))
+                a = CDbl(Format(CDbl(a), "N2"))
                 a = Replace(a, ",", ".")
                 a = Replace(a, " ", "").Trim
                 Celda = "                <Cell><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & a & "</Data></Cell>"
@@ -459,13 +458,14 @@ Partial Public Class ExportarDocumento
             TotalAM = f_intTotalCaraterRepetido(a, "am")
             TotalPM = f_intTotalCaraterRepetido(a, "pm")
 
-            ' Needs both "am" and "pm" in the text, plus a ":" and no "/". Only then is the
-            ' value given the Medium Time style.
-            If TotalAM >= 1 And TotalPM >= 1 And TotalPuntos >= 1 And TotalBarras = 0 Then
+            ' Needs "am" or "pm" in the text, plus a ":" and no "/". Only then is the value
+            ' given the Medium Time style.
+            If (TotalAM >= 1 Or TotalPM >= 1) And TotalPuntos >= 1 And TotalBarras = 0 Then
                 Style = "s68"
                 ' ss:Type "DateTime" takes the "yyyy-MM-ddTHH:mm:ss.000" form whatever display
-                ' style is chosen; the style only changes how Excel shows it.
-                a = Format(CDate(a), "yyyy-MM-ddTHH:mm:ss") & ".000"
+                ' style is chosen; the style only changes how Excel shows it. A time alone goes
+                ' on the day 1899-12-31, as below.
+                a = "1899-12-31" & "T" & Format(CDate(a), "HH:mm:ss") & ".000"
                 Celda = "                <Cell ss:StyleID=" & cComilla & Style & cComilla & "><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & a & "</Data></Cell>"
             ElseIf TotalPuntos >= 1 And TotalBarras >= 1 Then
                 Style = "s69"
@@ -605,7 +605,7 @@ Partial Public Class ExportarDocumento
             With dgv
                 For intCol = 0 To .ColumnCount - 1
                     ' Header text is written in upper case.
-                    Codigo = "                <Cell ss:StyleID=" & cComilla & "s66" & cComilla & "><Data ss:Type=" & cComilla & "String" & cComilla & ">" & .Columns(intCol).HeaderText.ToString.ToUpper & "</Data></Cell>"
+                    Codigo = "                <Cell ss:StyleID=" & cComilla & "s66" & cComilla & "><Data ss:Type=" & cComilla & "String" & cComilla & ">" & ReemplazarValoresXML(.Columns(intCol).HeaderText.ToString.ToUpper) & "</Data></Cell>"
                     SW.WriteLine(Codigo)
                     SW.Flush()
                 Next
@@ -686,6 +686,8 @@ Partial Public Class ExportarDocumento
             RaiseEvent AfterExport(Me, New System.EventArgs)
             Return True
         Catch ex As Exception
+            MsgBox(ex.Message)
+            If SW IsNot Nothing Then SW.Close()
             Return False
         Finally
             SW = Nothing
@@ -796,7 +798,7 @@ Partial Public Class ExportarDocumento
                 For intCol = 0 To .Columns.Count - 1
                     ' Unlike the grid export, this one writes ColumnName without changing its
                     ' case.
-                    Codigo = "                <Cell ss:StyleID=" & cComilla & "s66" & cComilla & "><Data ss:Type=" & cComilla & "String" & cComilla & ">" & .Columns(intCol).ColumnName & "                </Data></Cell>"
+                    Codigo = "                <Cell ss:StyleID=" & cComilla & "s66" & cComilla & "><Data ss:Type=" & cComilla & "String" & cComilla & ">" & ReemplazarValoresXML(.Columns(intCol).ColumnName) & "</Data></Cell>"
                     SW.WriteLine(Codigo)
                     SW.Flush()
                 Next
@@ -877,6 +879,8 @@ Partial Public Class ExportarDocumento
             RaiseEvent AfterExport(Me, New System.EventArgs)
             Return True
         Catch ex As Exception
+            MsgBox(ex.Message)
+            If SW IsNot Nothing Then SW.Close()
             Return False
         Finally
             SW = Nothing
