@@ -70,6 +70,11 @@ Public Class ControlesTests
         chk2.SyS.AllowNull = True
         chk2.Checked = False
         Assert.False(chk2.Checked)
+        ' A box may be checked before it is put in a container.
+        Dim chk3 As New SySCheckBox
+        chk3.SyS.RadioGroupIndex = 0
+        chk3.Checked = True
+        Assert.True(chk3.Checked)
 
         Mostrar(frm, Sub() chk1.Focus(),
                      Sub() SendKeys.Send("{ENTER}"),
@@ -171,6 +176,10 @@ Public Class ControlesTests
         mtb.SyS.MinValue = "01/01/2000"
         mtb.SyS.MaxValue = "12/31/2030"
         mtb.SyS.NullValue = "06/15/2020"
+        ' The setting reaches the masked box that cuts and copies.
+        Assert.Equal(MaskFormat.IncludePromptAndLiterals, CType(mtb, MaskedTextBox).CutCopyMaskFormat)
+        mtb.CutCopyMaskFormat = MaskFormat.ExcludePromptAndLiterals
+        Assert.Equal(MaskFormat.ExcludePromptAndLiterals, CType(mtb, MaskedTextBox).CutCopyMaskFormat)
         Dim btn As New Button
         Mostrar(Formulario(mtb, btn),
                 Sub() mtb.Focus(),
@@ -208,7 +217,13 @@ Public Class ControlesTests
                 Sub()
                     Assert.True(btn.Focused)
                     Assert.Equal("06/15/2020", mtb.Text)
-                End Sub)
+                    ' A date stays when AutoTab is off.
+                    mtb.SyS.AutoTab = False
+                    mtb.Text = "03/03/2021"
+                    mtb.Focus()
+                End Sub,
+                Sub() SendKeys.Send("{ENTER}"),
+                Sub() Assert.Equal("03/03/2021", mtb.Text))
     End Sub
 
     <Fact>
@@ -225,6 +240,7 @@ Public Class ControlesTests
         Assert.False(op1.Checked)
         grupo.Items.Remove(op1)
         Assert.False(grupo.Items.Contains(op1))
+        Assert.Null(op1.Parent)
         Assert.Equal(1, grupo.Items.Count)
     End Sub
 

@@ -78,6 +78,7 @@ Friend Class DesignerRadioButtonGroup
                 End Try
             End If
         End If
+        EditList.Dispose()
 
     End Sub
 
@@ -190,5 +191,6 @@ Public Class RadioGroupItemCollection
         ' Throws if the button is not in the collection, leaving its group reference untouched.
         MyBase.List.Remove(Item)
         Item.RadioButtonGroup = Nothing
+        Item.Parent = Nothing
     End Sub
 End Class

@@ -51,7 +51,7 @@ Public Class SySCheckBox
     Protected Overrides Sub OnCheckedChanged(ByVal e As System.EventArgs)
         Dim RadioGroup As List(Of SySCheckBox) = Nothing
         'Establecemos un tipo de agrupamiento.'
-        If m_SyS.RadioGroupIndex >= 0 Then 'Agrupamos
+        If m_SyS.RadioGroupIndex >= 0 And Me.Parent IsNot Nothing Then 'Agrupamos
             ' The list holds only the checked members of this group, including this box when it is
             ' checked.
             RadioGroup = FindRadioGroupList()
@@ -65,8 +65,7 @@ Public Class SySCheckBox
             ElseIf RadioGroup.Count > 1 Then
                 'Si estamos marcando otro radio, desmarcamos a los demás'
                 For Each ChkBox As SySCheckBox In RadioGroup
-                    ' Members are matched by Name, not by reference.
-                    If ChkBox.Name = Me.Name Then
+                    If ChkBox Is Me Then
                         'Nada
                     Else
                         ' Each uncheck re-enters that box's OnCheckedChanged. That call still

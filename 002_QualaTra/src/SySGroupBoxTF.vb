@@ -31,8 +31,9 @@ Partial Public Class SySGroupBoxTF
         Set(ByVal Value As String)
             grp.Text = Value
             ' Re-runs the layout of grp and pnl; the panel's horizontal place follows the caption
-            ' width on the next paint.
+            ' width on the paint that Invalidate asks for.
             GroupBoxTF_Resize(Me, New System.EventArgs)
+            Me.Invalidate()
         End Set
     End Property
 

@@ -9,6 +9,7 @@ Public Class SySMaskedTextBox
         ' Created here so the focus and key handlers always find settings; the designer writes
         ' sub-properties into this object.
         m_Sys = New Propiedades
+        MyBase.CutCopyMaskFormat = m_CutCopyMaskFormat
     End Sub
 
     Private m_Sys As Propiedades
@@ -32,6 +33,7 @@ Public Class SySMaskedTextBox
         End Get
         Set(ByVal Value As MaskFormat)
             m_CutCopyMaskFormat = Value
+            MyBase.CutCopyMaskFormat = Value
         End Set
     End Property
 
@@ -61,7 +63,7 @@ Public Class SySMaskedTextBox
                 EC(sender, e.KeyChar, m_Sys.AllowNullValue, 1)
             ElseIf m_Sys.AllowNullValue Then
                 EC(sender, e.KeyChar, m_Sys.AllowNullValue, 1)
-                If m_Sys.NullValue <> "" Then sender.text = m_Sys.NullValue
+                If m_Sys.NullValue <> "" And Not IsDate(sender.Text) Then sender.text = m_Sys.NullValue
             End If
         End If
     End Sub
