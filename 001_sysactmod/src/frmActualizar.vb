@@ -18,12 +18,10 @@ Public Class frmActualizar
         lblMensajes.Text = "Finalizando Proceso... Gracias!!"
 
         Dim p As New Process
-        Dim pActual As New Process
         'Run app
-        pActual = Process.GetCurrentProcess
         p.StartInfo.FileName = m_strDestino & System.IO.Path.GetFileName(m_strParametros(1))
         ' The restarted application receives this updater's process number as its only argument.
-        p.StartInfo.Arguments = pActual.Id
+        p.StartInfo.Arguments = Process.GetCurrentProcess.Id
         p.Start()
         ' Closing the main form ends the updater.
         Me.Close()
@@ -150,7 +148,7 @@ Public Class frmActualizar
     Private Shared Sub CopiarArchivos(ByVal DirectorioOrigen As String, _
                             ByVal DirectorioDestino As String, _
                             Optional ByVal CopiarSubDirectorios As Boolean = True, _
-                            Optional ByVal SobreEsctibirArchivos As Boolean = True)
+                            Optional ByVal SobreEscribirArchivos As Boolean = True)
         Dim diOrigen As New IO.DirectoryInfo(DirectorioOrigen)
 
         Dim diSubDirectorios() As IO.DirectoryInfo = diOrigen.GetDirectories
@@ -174,7 +172,7 @@ Public Class frmActualizar
 
         For Each arcArchivo In arrArchivos
             strDestinoArchivo = System.IO.Path.Combine(DirectorioDestino, arcArchivo.Name)
-            arcArchivo.CopyTo(strDestinoArchivo, SobreEsctibirArchivos)
+            arcArchivo.CopyTo(strDestinoArchivo, SobreEscribirArchivos)
         Next
 
 
@@ -186,7 +184,7 @@ Public Class frmActualizar
             For Each subDir In diSubDirectorios
                 strNuevoDir = System.IO.Path.Combine(DirectorioDestino, subDir.Name)
                 CopiarArchivos(subDir.FullName, strNuevoDir, CopiarSubDirectorios, _
-                SobreEsctibirArchivos)
+                SobreEscribirArchivos)
             Next
         End If
     End Sub
