@@ -162,7 +162,7 @@ Partial Public Class ExportarDocumento
         ' Each call resets the range to the first row through the row count. This replaces any
         ' DesdeFila and HastaFila set earlier or in the designer.
         m_SyS.DesdeFila = 1
-        m_SyS.HastaFila = CType(m_Objeto, DataGridView).RowCount
+        m_SyS.HastaFila = DataGridView.RowCount
         If MostrarCuadroDialogo Then
             ExportarCajaDialogo()
         Else
@@ -172,7 +172,7 @@ Partial Public Class ExportarDocumento
     Public Sub Exportar(ByVal DataTable As DataTable, ByVal MostrarCuadroDialogo As Boolean)
         m_Objeto = DataTable
         m_SyS.DesdeFila = 1
-        m_SyS.HastaFila = CType(m_Objeto, DataTable).Rows.Count
+        m_SyS.HastaFila = DataTable.Rows.Count
         If MostrarCuadroDialogo Then
             ExportarCajaDialogo()
         Else
@@ -364,8 +364,7 @@ Partial Public Class ExportarDocumento
         End Try
     End Function
     Private Function ReemplazarValoresXML(ByVal Cadena As String) As String
-        Dim cComilla As Char = Chr(34)
-        ReemplazarValoresXML = ""
+        Dim cComilla As Char = ControlChars.Quote
         ReemplazarValoresXML = Cadena
         ' The ampersand is replaced first so the entities added by the later replacements are
         ' not escaped a second time: "<" becomes "&lt;", not "&amp;lt;".
@@ -375,12 +374,12 @@ Partial Public Class ExportarDocumento
         ReemplazarValoresXML = Replace(ReemplazarValoresXML, cComilla, "&quot;")
         ReemplazarValoresXML = Replace(ReemplazarValoresXML, "'", "&apos;")
     End Function
-    Private Function f_intTotalCaraterRepetido(ByVal Cadenas As String, ByVal CareterBuscar As String) As Integer
+    Private Function f_intTotalCaracterRepetido(ByVal Cadena As String, ByVal CaracterBuscar As String) As Integer
         ' Counts by length difference, so the result is the number of matched characters, not
         ' the number of matches. A search for "am" in "10:30 am" gives 8 - 6 = 2. Replace
         ' compares case-sensitively here, so "AM" is not counted. Callers only test for zero
         ' or at least one.
-        Return Len(Cadenas) - Len(Replace(Cadenas, CareterBuscar, Nothing))
+        Return Len(Cadena) - Len(Replace(Cadena, CaracterBuscar, Nothing))
     End Function
     ''' <summary>
     ''' Turns one trimmed cell text into a SpreadsheetML Cell element. Numbers are tried before
@@ -388,75 +387,73 @@ Partial Public Class ExportarDocumento
     ''' date checks.
     ''' </summary>
     Private Function f_strOrganizarDatos(ByVal Datos) As String
-        Dim cComilla As Char = Chr(34)
-        Dim a As String = ""
+        Dim cComilla As Char = ControlChars.Quote
+        Dim Texto As String = ""
         Dim Celda As String
         Dim Tipo As String = "String"
         Dim Style As String
         Dim TotalPuntos, TotalComas, TotalPesos, TotalBarras, TotalAM, TotalPM As Integer
-        Dim Formato As String
         Style = "s67"
-        Formato = ""
-        a = Trim(Datos)
+        Texto = Trim(Datos)
         ' IsNumeric accepts the current culture's currency signs and group separators, which
         ' is why "$", "." and "," are counted before a style is chosen.
-        If IsNumeric(a) Then
+        If IsNumeric(Texto) Then
             TotalPuntos = 0 : TotalComas = 0 : TotalPesos = 0
-            TotalPuntos = f_intTotalCaraterRepetido(a, ".")
-            TotalComas = f_intTotalCaraterRepetido(a, ",")
-            TotalPesos = f_intTotalCaraterRepetido(a, "$")
+            TotalPuntos = f_intTotalCaracterRepetido(Texto, ".")
+            TotalComas = f_intTotalCaracterRepetido(Texto, ",")
+            TotalPesos = f_intTotalCaracterRepetido(Texto, "$")
             Tipo = "Number"
             ' More than one "." or "," marks a grouped or dotted code such as "1.234.567". It
             ' is kept as text so Excel does not reinterpret it as a number.
             If TotalPuntos > 1 Or TotalComas > 1 Then
                 Style = "s67" : Tipo = "String"
-                a = ReemplazarValoresXML(a)
-                Celda = "                <Cell ss:StyleID=" & cComilla & Style & cComilla & "><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & a & "</Data></Cell>"
+                Texto = ReemplazarValoresXML(Texto)
+                Celda = "                <Cell ss:StyleID=" & cComilla & Style & cComilla & "><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & Texto & "</Data></Cell>"
             ElseIf TotalPesos >= 1 Then
                 Style = "s72"
-                If Int(a) <> a Then
+                If Int(Texto) <> Texto Then
                     ' Rounds to two decimals and normalises the decimal mark to "." for the
                     ' XML. Example: 1234.567 gives "1,234.57" with N2, CDbl reads it back as
                     ' 1234.57, and a comma-decimal culture's "1234,57" becomes "1234.57".
-                    a = CDbl(Format(CDbl(a), "N2"))
-                    a = Replace(a, ",", ".")
+                    Texto = CDbl(Format(CDbl(Texto), "N2"))
+                    Texto = Replace(Texto, ",", ".")
                 End If
 
-                a = ReemplazarValoresXML(a)
+                Texto = ReemplazarValoresXML(Texto)
                 ' The "$" is stripped after the Currency style s72 is chosen, so Excel
                 ' supplies the sign from that format.
-                a = Replace(a, "$", "").Trim
-                a = Replace(a, " ", "").Trim
-                Celda = "                <Cell ss:StyleID=" & cComilla & Style & cComilla & "><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & a & "</Data></Cell>"
-            ElseIf Mid(a, 1, 1) = "0" Then
+                Texto = Replace(Texto, "$", "").Trim
+                Texto = Replace(Texto, " ", "").Trim
+                Celda = "                <Cell ss:StyleID=" & cComilla & Style & cComilla & "><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & Texto & "</Data></Cell>"
+            ElseIf Mid(Texto, 1, 1) = "0" Then
                 Style = "s67" : Tipo = "String"
-                a = ReemplazarValoresXML(a)
-                Celda = "                <Cell ss:StyleID=" & cComilla & Style & cComilla & "><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & a & "</Data></Cell>"
-            ElseIf Int(a) <> a Then
+                Texto = ReemplazarValoresXML(Texto)
+                Celda = "                <Cell ss:StyleID=" & cComilla & Style & cComilla & "><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & Texto & "</Data></Cell>"
+            ElseIf Int(Texto) <> Texto Then
                 ' The same two-decimal rounding and "." normalisation as the currency branch,
                 ' written without a style so the column style applies.
-                a = CDbl(Format(CDbl(a), "N2"))
-                a = Replace(a, ",", ".")
-                a = Replace(a, " ", "").Trim
-                Celda = "                <Cell><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & a & "</Data></Cell>"
-            ElseIf Int(a) = a Then
-                a = Replace(a, " ", "").Trim
-                Celda = "                <Cell><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & a & "</Data></Cell>"
+                Texto = CDbl(Format(CDbl(Texto), "N2"))
+                Texto = Replace(Texto, ",", ".")
+                Texto = Replace(Texto, " ", "").Trim
+                Celda = "                <Cell><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & Texto & "</Data></Cell>"
+            ElseIf Int(Texto) = Texto Then
+                Texto = Replace(Texto, " ", "").Trim
+                Celda = "                <Cell><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & Texto & "</Data></Cell>"
             Else
                 Style = "s67" : Tipo = "String"
-                a = ReemplazarValoresXML(a)
-                Celda = "                <Cell ss:StyleID=" & cComilla & Style & cComilla & "><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & a & "</Data></Cell>"
+                Texto = ReemplazarValoresXML(Texto)
+                Celda = "                <Cell ss:StyleID=" & cComilla & Style & cComilla & "><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & Texto & "</Data></Cell>"
             End If
-        ElseIf IsDate(a) Then
+        ElseIf IsDate(Texto) Then
             ' IsDate and CDate parse with the current culture, so the day and month order of a
             ' text like "03/04/05" depends on it. TotalPuntos counts ":" here and TotalBarras
             ' counts "/".
             TotalBarras = 0 : TotalPuntos = 0 : TotalAM = 0 : TotalPM = 0
             Tipo = "DateTime"
-            TotalPuntos = f_intTotalCaraterRepetido(a, ":")
-            TotalBarras = f_intTotalCaraterRepetido(a, "/")
-            TotalAM = f_intTotalCaraterRepetido(a, "am")
-            TotalPM = f_intTotalCaraterRepetido(a, "pm")
+            TotalPuntos = f_intTotalCaracterRepetido(Texto, ":")
+            TotalBarras = f_intTotalCaracterRepetido(Texto, "/")
+            TotalAM = f_intTotalCaracterRepetido(Texto, "am")
+            TotalPM = f_intTotalCaracterRepetido(Texto, "pm")
 
             ' Needs "am" or "pm" in the text, plus a ":" and no "/". Only then is the value
             ' given the Medium Time style.
@@ -465,31 +462,31 @@ Partial Public Class ExportarDocumento
                 ' ss:Type "DateTime" takes the "yyyy-MM-ddTHH:mm:ss.000" form whatever display
                 ' style is chosen; the style only changes how Excel shows it. A time alone goes
                 ' on the day 1899-12-31, as below.
-                a = "1899-12-31" & "T" & Format(CDate(a), "HH:mm:ss") & ".000"
-                Celda = "                <Cell ss:StyleID=" & cComilla & Style & cComilla & "><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & a & "</Data></Cell>"
+                Texto = "1899-12-31" & "T" & Format(CDate(Texto), "HH:mm:ss") & ".000"
+                Celda = "                <Cell ss:StyleID=" & cComilla & Style & cComilla & "><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & Texto & "</Data></Cell>"
             ElseIf TotalPuntos >= 1 And TotalBarras >= 1 Then
                 Style = "s69"
-                a = Format(CDate(a), "yyyy-MM-ddTHH:mm:ss") & ".000"
-                Celda = "                <Cell ss:StyleID=" & cComilla & Style & cComilla & "><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & a & "</Data></Cell>"
+                Texto = Format(CDate(Texto), "yyyy-MM-ddTHH:mm:ss") & ".000"
+                Celda = "                <Cell ss:StyleID=" & cComilla & Style & cComilla & "><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & Texto & "</Data></Cell>"
             ElseIf TotalPuntos >= 0 And TotalBarras >= 1 Then
                 Style = "s71"
-                a = Format(CDate(a), "yyyy-MM-dd") & "T00:00:00.000"
-                Celda = "                <Cell ss:StyleID=" & cComilla & Style & cComilla & "><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & a & "</Data></Cell>"
+                Texto = Format(CDate(Texto), "yyyy-MM-dd") & "T00:00:00.000"
+                Celda = "                <Cell ss:StyleID=" & cComilla & Style & cComilla & "><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & Texto & "</Data></Cell>"
             ElseIf TotalPuntos >= 1 And TotalBarras >= 0 Then
                 Style = "s70"
                 ' A ":" without a "/" is a time alone. Excel's XML format stores time-only
                 ' values on the day 1899-12-31.
-                a = "1899-12-31" & "T" & Format(CDate(a), "HH:mm:ss") & ".000"
-                Celda = "                <Cell ss:StyleID=" & cComilla & Style & cComilla & "><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & a & "</Data></Cell>"
+                Texto = "1899-12-31" & "T" & Format(CDate(Texto), "HH:mm:ss") & ".000"
+                Celda = "                <Cell ss:StyleID=" & cComilla & Style & cComilla & "><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & Texto & "</Data></Cell>"
             Else
                 Style = "s67" : Tipo = "String"
-                a = ReemplazarValoresXML(a)
-                Celda = "                <Cell ss:StyleID=" & cComilla & Style & cComilla & "><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & a & "</Data></Cell>"
+                Texto = ReemplazarValoresXML(Texto)
+                Celda = "                <Cell ss:StyleID=" & cComilla & Style & cComilla & "><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & Texto & "</Data></Cell>"
             End If
         Else
             Style = "s67" : Tipo = "String"
-            a = ReemplazarValoresXML(a)
-            Celda = "                <Cell ss:StyleID=" & cComilla & Style & cComilla & "><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & a & "</Data></Cell>"
+            Texto = ReemplazarValoresXML(Texto)
+            Celda = "                <Cell ss:StyleID=" & cComilla & Style & cComilla & "><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & Texto & "</Data></Cell>"
         End If
 
         Return Celda
@@ -500,10 +497,7 @@ Partial Public Class ExportarDocumento
         Dim intRow As Integer = 0
         Dim intCol As Integer = 0
         Dim strTmp As String = Format(Now, "yyyy-MM-dd") & "T" & Format(Now, "HH:mm:ss") & "Z"
-        Dim cComilla As Char = Chr(34)
-        Dim tmp As String = ""
-        Dim repoFila As String = ""
-        Dim tmpx As String = ""
+        Dim cComilla As Char = ControlChars.Quote
         Dim Datos As String = ""
         Dim Codigo As String = ""
         Dim Tipo As String = "String"
@@ -615,7 +609,6 @@ Partial Public Class ExportarDocumento
             Cursor.Current = Cursors.Arrow
 
             Cursor.Current = Cursors.WaitCursor
-            tmpx = ""
             With dgv
                 ' All rows are exported here. TodasFilas, DesdeFila and HastaFila are read
                 ' only by the CSV/TXT writers.
@@ -641,7 +634,6 @@ Partial Public Class ExportarDocumento
                             Codigo = "                <Cell ss:StyleID=" & cComilla & Style & cComilla & "><Data ss:Type=" & cComilla & Tipo & cComilla & ">" & Datos & "</Data></Cell>"
                         Else
                             Datos = .Rows(intRow).Cells(intCol).Value.ToString.Trim
-                            Datos = Trim(Datos)
                             Codigo = f_strOrganizarDatos(Datos)
                         End If
                         SW.WriteLine(Codigo)
@@ -700,10 +692,7 @@ Partial Public Class ExportarDocumento
         Dim intRow As Integer = 0
         Dim intCol As Integer = 0
         Dim strTmp As String = Format(Now, "yyyy-MM-dd") & "T" & Format(Now, "HH:mm:ss") & "Z"
-        Dim cComilla As Char = Chr(34)
-        Dim tmp As String = ""
-        Dim repoFila As String = ""
-        Dim tmpx As String = ""
+        Dim cComilla As Char = ControlChars.Quote
         Dim Datos As String = ""
         Dim Codigo As String = ""
         Dim Tipo As String = "String"
@@ -809,7 +798,6 @@ Partial Public Class ExportarDocumento
             Cursor.Current = Cursors.Arrow
 
             Cursor.Current = Cursors.WaitCursor
-            tmpx = ""
             With dtb
                 For intRow = 0 To .Rows.Count - 1
                     Application.DoEvents()
