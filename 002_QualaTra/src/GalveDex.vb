@@ -87,7 +87,7 @@ Public Class GalveDex
     End Sub
 
     Private Sub GalveDex_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
-        If m_Sys.AutoTab = True Then EC(sender, e.KeyChar, m_SyS.AllowNullValue, True)
+        If m_SyS.AutoTab = True Then EC(sender, e.KeyChar, m_SyS.AllowNullValue, True)
     End Sub
 
     ''' <summary>
@@ -95,9 +95,9 @@ Public Class GalveDex
     ''' Otherwise the trimmed text must be non-empty and AutoTab on.
     ''' </summary>
     Private Sub EC(ByRef Objeto As Object, ByVal KeyChar As Char, Optional ByRef Vacio As Boolean = False, Optional ByRef AutoTab As Boolean = True)
-        If Vacio And Asc(KeyChar) = 13 Then
+        If Vacio And KeyChar = ControlChars.Cr Then
             SendKeys.Send("{tab}")
-        ElseIf Trim(Objeto.text) <> "" And Asc(KeyChar) = 13 And AutoTab Then
+        ElseIf Trim(Objeto.text) <> "" And KeyChar = ControlChars.Cr And AutoTab Then
             SendKeys.Send("{tab}")
         End If
     End Sub
@@ -105,6 +105,6 @@ Public Class GalveDex
     Private Sub GalveDex_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' Chr of the key code turns Keys.Enter (13) into the same character the Enter test checks,
         ' so this path follows the same rules.
-        If m_Sys.AutoTab = True And Me.AutoCompleteMode <> AutoCompleteMode.None Then EC(sender, Chr(e.KeyCode), m_SyS.AllowNullValue, True)
+        If m_SyS.AutoTab = True And Me.AutoCompleteMode <> AutoCompleteMode.None Then EC(sender, Chr(e.KeyCode), m_SyS.AllowNullValue, True)
     End Sub
 End Class

@@ -21,8 +21,6 @@ Friend Class DesignerRadioButtonGroup
 
         MyBase.Initialize(component)
         MyControl = component
-        Dim selectionservice As ISelectionService = DirectCast(GetService(GetType(ISelectionService)), ISelectionService)
-        Dim componentchangeservice As IComponentChangeService = DirectCast(GetService(GetType(IComponentChangeService)), IComponentChangeService)
 
     End Sub
 

@@ -37,9 +37,9 @@ Public Class SySCheckBox
     End Sub
 
     Private Sub SySCheckBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
-        ' Character 13 is Enter. SendKeys sends Tab, so focus moves to the next control in tab
-        ' order.
-        If Asc(e.KeyChar) = 13 And m_SyS.AutoTab = True Then
+        ' Enter arrives as a carriage return. SendKeys sends Tab, so focus moves to the next control
+        ' in tab order.
+        If e.KeyChar = ControlChars.Cr And m_SyS.AutoTab = True Then
             SendKeys.Send("{tab}")
         End If
     End Sub
@@ -101,7 +101,6 @@ Public Class SySCheckBox
     End Function
 
     Private Function FindRadioGroupList() As List(Of SySCheckBox)
-        Dim X As New List(Of SySCheckBox)()
         ' Climbs to the topmost ancestor, so boxes with the same index in different panels of one
         ' form share a group. The box must have a parent, because with none Parent.Parent throws.
         Dim Parent As Control = Nothing, ParentFound As Boolean = False

@@ -27,8 +27,8 @@ Public Class SySCheckedListBox
     Private m_SyS As Propiedades
 
     Private Sub SySCheckedListBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
-        ' 13 is Enter. SendKeys moves focus on as Tab would.
-        If m_SyS.AutoTab = True And Asc(e.KeyChar) = 13 Then
+        ' Enter arrives as a carriage return. SendKeys moves focus on as Tab would.
+        If m_SyS.AutoTab = True And e.KeyChar = ControlChars.Cr Then
             SendKeys.Send("{tab}")
         End If
     End Sub

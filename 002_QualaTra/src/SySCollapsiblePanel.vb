@@ -182,7 +182,7 @@ Public Class SySCollapsiblePanel
         End Property
     End Class
 
-    Private Sub ColapsablePanel_ControlAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.ControlEventArgs) _
+    Private Sub SySCollapsiblePanel_ControlAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.ControlEventArgs) _
      Handles Me.ControlAdded
         ' The ToolStrip docks at the top. Keeping it at the back of the z-order makes docking
         ' place it first, so controls added later do not cover the header.
@@ -241,7 +241,6 @@ Public Class SySCollapsiblePanel
 
     Private Sub SySCollapsiblePanel_Move(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Move
         If Me.m_SyS.PartnerPanel Is Nothing Then Exit Sub
-        Me.m_SyS.MoverAcoplarControlAsociado()
         Me.m_SyS.MoverAcoplarControlAsociado()
     End Sub
 

@@ -35,7 +35,7 @@ Public Class SySListBox
     Private Sub SySListBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
         ' Enter (character 13) sends Tab so focus moves to the next control in tab order. The key
         ' is not marked handled.
-        If m_Sys.AutoTab And Asc(e.KeyChar) = 13 Then SendKeys.Send("{tab}")
+        If m_Sys.AutoTab And e.KeyChar = ControlChars.Cr Then SendKeys.Send("{tab}")
     End Sub
 
     ''' <summary>

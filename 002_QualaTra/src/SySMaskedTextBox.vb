@@ -37,7 +37,7 @@ Public Class SySMaskedTextBox
         End Set
     End Property
 
-    Private Sub SySTextBox_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.GotFocus
+    Private Sub SySMaskedTextBox_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.GotFocus
         sender.BackColor = m_Sys.BackColorGotFocus
         ' Selecting all lets typing replace the whole value; AutoSelect defaults to True.
         If m_Sys.AutoSelect Then sender.SelectAll()
@@ -45,24 +45,24 @@ Public Class SySMaskedTextBox
 
     ''' <summary>
     ''' Sends Tab on Enter when Vacio is True, or when the text is not blank after trimming and
-    ''' AutoTab is True. The callers pass 1, which becomes True.
+    ''' AutoTab is True.
     ''' </summary>
     Private Sub EC(ByRef Objeto As Object, ByVal KeyChar As Char, Optional ByRef Vacio As Boolean = False, Optional ByRef AutoTab As Boolean = True)
-        If Vacio And Asc(KeyChar) = 13 Then
+        If Vacio And KeyChar = ControlChars.Cr Then
             SendKeys.Send("{tab}")
-        ElseIf Trim(Objeto.text) <> "" And Asc(KeyChar) = 13 And AutoTab Then
+        ElseIf Trim(Objeto.text) <> "" And KeyChar = ControlChars.Cr And AutoTab Then
             SendKeys.Send("{tab}")
         End If
     End Sub
 
     Private Sub SySMaskedTextBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ControlChars.Cr Then
             ' A valid date reaches EC with AllowNullValue as Vacio. The text is not blank, so EC
             ' moves on.
             If m_Sys.AutoTab And IsDate(sender.Text) Then
-                EC(sender, e.KeyChar, m_Sys.AllowNullValue, 1)
+                EC(sender, e.KeyChar, m_Sys.AllowNullValue, True)
             ElseIf m_Sys.AllowNullValue Then
-                EC(sender, e.KeyChar, m_Sys.AllowNullValue, 1)
+                EC(sender, e.KeyChar, m_Sys.AllowNullValue, True)
                 If m_Sys.NullValue <> "" And Not IsDate(sender.Text) Then sender.text = m_Sys.NullValue
             End If
         End If
@@ -73,7 +73,7 @@ Public Class SySMaskedTextBox
     ''' only when set and accepted by IsDate. With MinValue 01/01/2000 in a day/month/year culture,
     ''' 31/12/1999 becomes 01/01/2000.
     ''' </summary>
-    Private Sub SySTextBox_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.LostFocus
+    Private Sub SySMaskedTextBox_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.LostFocus
         ' Order is colour, then null replacement, then range checks. A NullValue that is a date is
         ' clamped too; one that is not a date skips the range checks.
         sender.BackColor = m_Sys.BackColorLostFocus

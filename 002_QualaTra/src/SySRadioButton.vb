@@ -23,8 +23,8 @@ Public Class SySRadioButton
     End Property
 
     Private Sub SySRadioButton_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
-        ' Character 13 is Enter. SendKeys sends Tab, so focus moves to the next control.
-        If m_SyS.AutoTab And Asc(e.KeyChar) = 13 Then SendKeys.Send("{tab}")
+        ' Enter arrives as a carriage return. SendKeys sends Tab, so focus moves to the next control.
+        If m_SyS.AutoTab And e.KeyChar = ControlChars.Cr Then SendKeys.Send("{tab}")
     End Sub
 
     <TypeConverter(GetType(ExpandableObjectConverter))> _

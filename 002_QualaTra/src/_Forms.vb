@@ -9,15 +9,10 @@ Public Class _Forms
 
     Public Function Add(ByRef Form As Form) As Form
 
-        Dim mColForm As New Form
-
-        mColForm = Form
-
         ' Forms are keyed by Name, so adding two forms with the same Name throws.
-        mCol.Add(mColForm, mColForm.Name)
+        mCol.Add(Form, Form.Name)
 
-        Add = mColForm
-        mColForm = Nothing
+        Add = Form
 
 
         ' Needs DockManager set first, since the tab goes on its strip.

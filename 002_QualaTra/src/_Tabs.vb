@@ -8,14 +8,9 @@ Public Class _Tabs
     ''' </summary>
     Public Function Add(ByRef Tab As Label) As Label
 
-        Dim mColTab As New Label
+        mCol.Add(Tab, Tab.Name)
 
-        mColTab = Tab
-
-        mCol.Add(mColTab, mColTab.Name)
-
-        Add = mColTab
-        mColTab = Nothing
+        Add = Tab
 
     End Function
 
