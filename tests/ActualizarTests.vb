@@ -20,7 +20,7 @@ Public Class ActualizarTests
     End Function
 
     <Fact>
-    Public Sub U1_CierraLaAppCopiaYLaReinicia()
+    Public Sub CierraLaAppCopiaYLaReinicia()
         Dim strCarpeta As String = NuevaCarpeta()
         Directory.CreateDirectory(Path.Combine(strCarpeta, "app"))
         Dim strApp As String = Path.Combine(strCarpeta, "app", "App.exe")
@@ -46,7 +46,7 @@ Public Class ActualizarTests
     End Sub
 
     <Fact>
-    Public Sub U2_SinArgumentoOSinCarpetaNuevaNoCopia()
+    Public Sub SinArgumentoOSinCarpetaNuevaNoCopia()
         Dim intId As Integer
         Actualizar("", intId)
 

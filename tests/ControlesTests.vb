@@ -26,7 +26,7 @@ Public Class ControlesTests
     End Function
 
     <Fact>
-    Public Sub D1_DockManagerPonePestanasYMuestraElFormulario()
+    Public Sub DockManagerPonePestanasYMuestraElFormulario()
         Dim dm As New DockManager
         Dim frm1 As New Form With {.Name = "Form1", .Text = "Primero"}
         Dim frm2 As New Form With {.Name = "Form2", .Text = "Segundo"}
@@ -51,7 +51,7 @@ Public Class ControlesTests
     End Sub
 
     <Fact>
-    Public Sub C1_SySCheckBoxAgrupaEnElFormularioYPasaConEnter()
+    Public Sub SySCheckBoxAgrupaEnElFormularioYPasaConEnter()
         Dim chk1 As New SySCheckBox With {.Name = "chk1"}
         Dim chk2 As New SySCheckBox With {.Name = "chk2"}
         chk1.SyS.RadioGroupIndex = 0
@@ -86,7 +86,7 @@ Public Class ControlesTests
     End Sub
 
     <Fact>
-    Public Sub C2_SySGroupBoxTFActivaSusControlesConSi()
+    Public Sub SySGroupBoxTFActivaSusControlesConSi()
         Dim grp As New SySGroupBoxTF With {.Text = "Opciones"}
         Dim txt As New TextBox
         grp.Controls.Add(txt)
@@ -109,7 +109,7 @@ Public Class ControlesTests
     End Sub
 
     <Fact>
-    Public Sub C3_SySCollapsiblePanelSeContraeYSeExpande()
+    Public Sub SySCollapsiblePanelSeContraeYSeExpande()
         Dim pnl As New SySCollapsiblePanel With {.Height = 120}
         Dim socio As New SySCollapsiblePanel
         Formulario(pnl, socio)
@@ -134,7 +134,7 @@ Public Class ControlesTests
     End Sub
 
     <Fact>
-    Public Sub C4_ComboYListasColoreanElFocoYPasanConEnter()
+    Public Sub ComboYListasColoreanElFocoYPasanConEnter()
         Dim cbo As New GalveDex
         Dim lst As New SySListBox
         Dim chl As New SySCheckedListBox
@@ -170,7 +170,7 @@ Public Class ControlesTests
     End Sub
 
     <Fact>
-    Public Sub C5_SySMaskedTextBoxCorrigeLaFechaAlSalirYPasaConEnter()
+    Public Sub SySMaskedTextBoxCorrigeLaFechaAlSalirYPasaConEnter()
         ' No mask: under Mono a masked box raises no KeyPress, so Enter could not reach the control.
         Dim mtb As New SySMaskedTextBox With {.Text = "12/31/1999"}
         mtb.SyS.MinValue = "01/01/2000"
@@ -227,7 +227,7 @@ Public Class ControlesTests
     End Sub
 
     <Fact>
-    Public Sub C6_RadioButtonGroupAgregaYQuitaOpciones()
+    Public Sub RadioButtonGroupAgregaYQuitaOpciones()
         Dim grupo As New RadioButtonGroup
         Dim op1 As New RadioGroupItem With {.Text = "Uno"}
         Dim op2 As New RadioGroupItem With {.Text = "Dos"}
@@ -245,7 +245,7 @@ Public Class ControlesTests
     End Sub
 
     <Fact>
-    Public Sub C6_RadioButtonGroupVerbosDeDiseno()
+    Public Sub RadioButtonGroupVerbosDeDiseno()
         Dim surface As New DesignSurface(GetType(Form))
         Dim host As IDesignerHost = surface.GetService(GetType(IDesignerHost))
         Dim grupo As RadioButtonGroup = host.CreateComponent(GetType(RadioButtonGroup))
@@ -266,7 +266,7 @@ Public Class ControlesTests
     End Sub
 
     <Fact>
-    Public Sub C7_ElneZaColTomaTextoDeNumeroEntero()
+    Public Sub ElneZaColTomaTextoDeNumeroEntero()
         Dim grilla As New ElneZa
         grilla.Col = "12"
         Assert.Equal("12", grilla.Col)
@@ -275,7 +275,7 @@ Public Class ControlesTests
     End Sub
 
     <Fact>
-    Public Sub C8_MarcaAguaTomaSuDisenoAlCrearse()
+    Public Sub MarcaAguaTomaSuDisenoAlCrearse()
         Dim marca As New MarcaAgua
         Assert.Equal(New Size(150, 20), marca.Size)
         Assert.Equal(SystemColors.Window, marca.BackColor)

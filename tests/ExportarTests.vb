@@ -51,7 +51,7 @@ Public Class ExportarTests
     End Function
 
     <Fact>
-    Public Sub E1_TablaACsvConSeparadorDelimitadorYFilas()
+    Public Sub TablaACsvConSeparadorDelimitadorYFilas()
         Dim exp As ExportarDocumento = Exportador(ExportarDocumento.Tipos.csv, ExportarDocumento.TipoSeparador.Coma)
         exp.SyS.DelimitadorTexto = """"
         exp.Exportar(Tabla(), False)
@@ -67,7 +67,7 @@ Public Class ExportarTests
     End Sub
 
     <Fact>
-    Public Sub E2_GrillaATxtAnchoFijo()
+    Public Sub GrillaATxtAnchoFijo()
         Dim exp As ExportarDocumento = Exportador(ExportarDocumento.Tipos.txt, ExportarDocumento.TipoSeparador.AnchoFijo)
         exp.Exportar(Grilla(), False)
         Assert.Equal({"uno72024-01-02", "dos82024-03-04x", "tres92024-05-06"}, Lineas("salida.txt"))
@@ -90,7 +90,7 @@ Public Class ExportarTests
     End Sub
 
     <Fact>
-    Public Sub E3_TablaAExcel2003()
+    Public Sub TablaAExcel2003()
         Dim c As XElement()() = Celdas(Tabla())
         Assert.Equal("Texto", c(0)(0).Value.Trim())
         Celda(c(1)(0), "String", "s67", "uno")
@@ -100,7 +100,7 @@ Public Class ExportarTests
     End Sub
 
     <Fact>
-    Public Sub E4_GrillaAExcel2003()
+    Public Sub GrillaAExcel2003()
         Dim dgv As DataGridView = Grilla()
         dgv.Columns(3).HeaderText = "Nulo <&>"
         Dim c As XElement()() = Celdas(dgv)
@@ -130,7 +130,7 @@ Public Class ExportarTests
     End Sub
 
     <Fact>
-    Public Sub E5_DialogoExportaSegunSusOpcionesYCancelarNoEscribe()
+    Public Sub DialogoExportaSegunSusOpcionesYCancelarNoEscribe()
         Dim exp As ExportarDocumento = Exportador(ExportarDocumento.Tipos.csv, ExportarDocumento.TipoSeparador.Coma)
         Dim blnComa, blnOtroActivo As Boolean
         Dim strTipo As String = Nothing
